@@ -78,8 +78,8 @@ Public Class FolderProcess
         Dim acept As Boolean = False
         Dim cext As String
         For Each cext In Me.filters
-            ' The comparison is case-sensitive: a filter "htm" does not accept "INDEX.HTM".
-            If fileUtils.getFileExt(fileName) = cext Then
+            ' The comparison ignores case: a filter "htm" accepts "INDEX.HTM".
+            If fileUtils.getFileExt(fileName).ToLower = cext.ToLower Then
                 acept = True
             End If
         Next

@@ -53,9 +53,10 @@ Public Class Form1
         Me.btn_selectAll.Text = Me.langAdmin.translate("SELECTALL")
         Me.btn_selectNone.Text = Me.langAdmin.translate("SELECTNONE")
         Me.btn_invertSel.Text = Me.langAdmin.translate("SELECTINVERT")
-        ' The banner image is chosen by language, e.g. resources\banner_<currentLang>.png next
-        ' to the executable. The Bitmap constructor throws if that file is missing.
-        Me.banner.Image = New Bitmap(System.AppDomain.CurrentDomain.BaseDirectory & "resources\banner_" & Me.langAdmin.currentLang & ".png")
+        ' The banner image is chosen by language, e.g. resources/banner_<currentLang>.png next
+        ' to the executable, joined with the system's own separator so that Bitmap finds it on
+        ' Windows and elsewhere. The Bitmap constructor throws if that file is missing.
+        Me.banner.Image = New Bitmap(Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "resources", "banner_" & Me.langAdmin.currentLang & ".png"))
     End Sub
 
     Private Sub btn_examinar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_examinar.Click
@@ -334,6 +335,7 @@ Public Class Form1
             Else
                 Me.DataGrid1.Item(pageFileIndex, 0) = False
             End If
+            pageFileLoop.doEdit = Me.DataGrid1.Item(pageFileIndex, 0)
             pageFileIndex += 1
         Next
     End Sub
@@ -347,7 +349,7 @@ Public Class Form1
         If Not Directory.Exists(FolderStr & "\flashJs") Then
             Directory.CreateDirectory(FolderStr & "\flashJs")
         End If
-        If Not File.Exists(FolderStr & "\flashJS\FLRelease1.js") Then
+        If Not File.Exists(FolderStr & "\flashJs\FLRelease1.js") Then
             File.Copy(OriginalProcRoot & "\flashJs\FLRelease1.js", FolderStr & "\flashJs\FLRelease1.js")
             File.Copy(OriginalProcRoot & "\flashJs\FLRelease2.js", FolderStr & "\flashJs\FLRelease2.js")
         End If

@@ -1,11 +1,10 @@
 Imports System.IO
 Public Class fileUtils
     ''' <summary>
-    ''' Splits on backslash only, so "C:\site\a.htm" gives "a.htm" and forward slashes are kept in
-    ''' the name.
+    ''' Splits on backslash and slash, so "C:\site\a.htm" and "/home/site/a.htm" give "a.htm".
     ''' </summary>
     Public Shared Function getFileName(ByVal path As String) As String
-        Dim dP() As String = path.Split("\"c)
+        Dim dP() As String = path.Split("\"c, "/"c)
         '//Return the last particion
         Return dP(dP.Length - 1)
     End Function
@@ -43,11 +42,12 @@ Public Class fileUtils
     End Function
     ''' <summary>
     ''' Counts only the depth difference, not folder names: base "C:\site" with file
-    ''' "C:\site\x\y\a.htm" gives "../../"; a file directly in base gives "./".
+    ''' "C:\site\x\y\a.htm", or base "/home/site" with "/home/site/x/y/a.htm", gives "../../";
+    ''' a file directly in base gives "./".
     ''' </summary>
     Public Shared Function getRelativePath(ByVal basepath As String, ByVal filePath As String) As String
-        Dim baseDP() As String = basepath.Split("\"c)
-        Dim fileDP() As String = filePath.Split("\"c)
+        Dim baseDP() As String = basepath.Split("\"c, "/"c)
+        Dim fileDP() As String = filePath.Split("\"c, "/"c)
         If baseDP.Length = fileDP.Length - 1 Then
             Return "./"
         End If
@@ -61,12 +61,12 @@ Public Class fileUtils
         Return s
     End Function
     ''' <summary>
-    ''' Base "C:\site" with file "C:\site\x\y\a.htm" gives "/x/y"; a file directly in base gives
-    ''' "/".
+    ''' Base "C:\site" with file "C:\site\x\y\a.htm", or base "/home/site" with
+    ''' "/home/site/x/y/a.htm", gives "/x/y"; a file directly in base gives "/".
     ''' </summary>
     Public Shared Function getLocalPath(ByVal basePath As String, ByVal filePath As String) As String
-        Dim baseDP() As String = basePath.Split("\"c)
-        Dim fileDP() As String = filePath.Split("\"c)
+        Dim baseDP() As String = basePath.Split("\"c, "/"c)
+        Dim fileDP() As String = filePath.Split("\"c, "/"c)
         If baseDP.Length = fileDP.Length - 1 Then
             Return "/"
         End If
