@@ -26,6 +26,7 @@ Namespace Tidy
 
         ' Tidy's own names for the options of TidyOptionId.
         Private Shared ReadOnly optionNames As String() = {"output-xml"}
+        Private text As String
         ' Fixed options first: UTF-8 in and out, the output led by a byte-order mark (the one
         ' mark that the caller drops), and no diagnostics printed.
         Private ReadOnly options As New List(Of String()) From {
@@ -38,8 +39,6 @@ Namespace Tidy
         Public Sub SetOptValue(ByVal id As TidyOptionId, ByVal value As String)
             options.Add(New String() {optionNames(id), value})
         End Sub
-
-        Private text As String
 
         Public Sub ParseString(ByVal html As String)
             Dim doc As IntPtr = tidyCreate()
