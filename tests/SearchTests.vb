@@ -10,11 +10,7 @@ Public Class SearchTests
         WritePage(site, "plain.html", "<p>no movie</p>")
         WritePage(site, "notes.txt", FlashObject("f.swf"))
         Using f As Form1 = ShowForm()
-            f.resetUI()
-            f.txt_otros.Text = "php, inc"
-            f.txt_directorio.Text = site
-            f.btn_buscarDocs.Visible = True
-            Assert.Empty(Answering(AddressOf f.btn_buscarDocs.PerformClick))
+            Assert.Empty(Search(f, site, "php, inc"))
             Dim rows As List(Of String) = GridRows(f)
             rows.Sort()
             Assert.Equal({"True / index.htm", "True /inc part.inc", "True /sub page.html", "True /sub/deeper DEEP.HTM"}, rows)

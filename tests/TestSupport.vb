@@ -77,10 +77,12 @@ Public Module TestSupport
     End Sub
 
     ''' <summary>
-    ''' Points the window at the site and runs Search, as after Browse; returns any messages.
+    ''' Points the window at the site and runs Search, as after Browse, with the extra types
+    ''' typed in Other; returns any messages.
     ''' </summary>
-    Public Function Search(ByVal f As Form1, ByVal site As String) As List(Of String)
+    Public Function Search(ByVal f As Form1, ByVal site As String, Optional ByVal other As String = "") As List(Of String)
         f.resetUI()
+        f.txt_otros.Text = other
         f.txt_directorio.Text = site
         f.btn_buscarDocs.Visible = True
         Return Answering(AddressOf f.btn_buscarDocs.PerformClick)
