@@ -49,6 +49,7 @@ Public Class FolderProcess
     '/////////////////compilarLista (Return list of pageFiles)
     Public Function compilarLista(ByVal baseDir As String) As ArrayList
         Me.baseDir = baseDir
+        Me.searchResult = New ArrayList
         recorrerDirectorio(baseDir)
         Return searchResult
     End Function

@@ -76,14 +76,14 @@ Public Class Form1
     Private Sub btn_buscarDocs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_buscarDocs.Click
         Dim filtro As ArrayList = Me.armarFiltro()
         Me.btn_buscarDocs.Text = Me.langAdmin.translate("SEARCHING")
-        ' A fresh list is needed before rebuilding, because stale entries would shift the
-        ' row-to-page indexes.
-        Me.editableList = New ArrayList
         ' The repaint lets the SEARCHING caption show before the scan blocks the UI thread.
         Me.Refresh()
         ' An empty filter means no type is checked and the extra-types box is blank, so no
-        ' scan is run.
+        ' scan is run and the last search's grid and pages stay as they are.
         If Not filtro.Count = 0 Then
+            ' A fresh list is needed before rebuilding, because stale entries would shift the
+            ' row-to-page indexes.
+            Me.editableList = New ArrayList
             Dim ProcesoFolder As New FolderProcess(filtro)
             Dim results As ArrayList = ProcesoFolder.compilarLista(Me.txt_directorio.Text)
             If results.Count = 0 Then
@@ -227,7 +227,7 @@ Public Class Form1
         ' selection handlers rely on that match.
         For Each x In results
             If x.editable Then
-                insertRow = New Object() {"Y", x.localpath, x.name}
+                insertRow = New Object() {"Y", x.name, x.localpath}
                 flashRelease.GalnoNex.ZENVITECGrid.CGrid.AddRowToTable(dt, insertRow)
                 editableList.Add(x)
             End If

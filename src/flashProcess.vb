@@ -93,6 +93,9 @@ Public Class flashProcess
             Dim okStructure As Boolean = True
             Try
                 xMl = buildXMLMatch(mtch.Value)
+                ' A block still to process needs its embed for the loader arguments; one without
+                ' it is reported like a malformed block and left as it is.
+                okStructure = xMl.OuterXml.IndexOf("processed=""true""") <> -1 OrElse xMl.SelectSingleNode("//embed") IsNot Nothing
             Catch ex As Exception
                 '//error en la creación del XML
                 okStructure = False

@@ -37,7 +37,7 @@ Public Class ProcessTests
     End Sub
 
     <Fact>
-    Public Sub ProcessLeavesProcessedObjectsAndLinkedScriptsAloneAndKeepsEachBackup()
+    Public Sub ProcessLeavesProcessedOrEmbedlessObjectsAndLinkedScriptsAloneAndKeepsEachBackup()
         Dim site As String = NewFolder()
         Dim done As String = FlashObject("old.swf").Replace("<object ", "<object processed=""true"" ")
         WritePage(site, "page.htm", done & vbLf & FlashObject("new.swf"))
@@ -63,6 +63,18 @@ Public Class ProcessTests
             Assert.Equal(first.Replace("</body>", FlashObject("later.swf") & "</body>"), File.ReadAllText(Path.Combine(site, "page.old0")))
             Search(f, site)
             Assert.Null(f.DataGrid1.DataSource)
+
+            ' A block with no embed is reported and left as it is; the run goes on.
+            Dim other As String = NewFolder()
+            Dim bare As String = Regex.Replace(FlashObject("bare.swf"), "<embed.*</embed>", "")
+            WritePage(other, Path.Combine("a", "page.htm"), bare & vbLf & FlashObject("x.swf"))
+            WritePage(other, "z.htm", FlashObject("z.swf"))
+            Search(f, other)
+            Assert.Contains("Error de estructura XML en el flash - page.htm", Process(f))
+            Dim page As String = File.ReadAllText(Path.Combine(other, "a", "page.htm"))
+            Assert.Contains(bare, page)
+            Assert.Contains("AC_RunFlContentX (""src"",""x.swf"",", page)
+            Assert.Contains("AC_RunFlContentX (""src"",""z.swf"",", File.ReadAllText(Path.Combine(other, "z.htm")))
         End Using
     End Sub
 End Class

@@ -95,7 +95,7 @@ Public Module TestSupport
         Dim rows As New List(Of String)
         Dim table As DataTable = CType(f.DataGrid1.DataSource, DataTable)
         For i As Integer = 0 To table.Rows.Count - 1
-            rows.Add(f.DataGrid1.Item(i, 0).ToString() & " " & f.DataGrid1.Item(i, 1).ToString() & " " & f.DataGrid1.Item(i, 2).ToString())
+            rows.Add(f.DataGrid1.Item(i, 0).ToString() & " " & f.DataGrid1.Item(i, 2).ToString() & " " & f.DataGrid1.Item(i, 1).ToString())
         Next
         Return rows
     End Function

@@ -112,8 +112,9 @@ Public Class CGridDateTimePickerStyle
                 TimePicker.Value = val
             End If
             TimePicker.Visible = True
-            ' Attached only after the value is set, so only user changes start editing.
-            AddHandler TimePicker.ValueChanged, AddressOf TimePickerValueChanged
+            ' Attached only after the value is set, so only user changes start editing, and
+            ' never on a read-only cell, so Commit has nothing to write there.
+            If Not ([readOnly] OrElse Me.ReadOnly) Then AddHandler TimePicker.ValueChanged, AddressOf TimePickerValueChanged
         Else
             If TimePicker.Value <> val Then
                 TimePicker.Value = val
