@@ -103,7 +103,6 @@ Public Class FolderProcess
                 End If
 
                 '//cambiar el archivo a no read only, 
-                Dim att As FileAttributes = File.GetAttributes(fileName)
                 ' Clears read-only and all other attributes so the page can be overwritten later.
                 File.SetAttributes(fileName, FileAttributes.Normal)
 
@@ -119,7 +118,6 @@ Public Class FolderProcess
 
     Public Function hasFlashesToEdit(ByVal fileText As String) As Boolean
         Dim result As Boolean = False
-        Dim rKBuilder As New Regex("")
         '//para cada file, editarlo
         Dim matches As System.Text.RegularExpressions.MatchCollection = Regex.Matches(fileText, "<object.*?</object>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         If matches.Count > 0 Then

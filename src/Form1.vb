@@ -220,7 +220,7 @@ Public Class Form1
         dt.Columns.Add("column3")
 
         Dim insertRow() As Object
-        Dim x As New pageFile
+        Dim x As pageFile
 
         ' Only editable pages get a row, and each row is added in the same order as its entry
         ' in editableList, so grid row i always matches editableList(i). The click and
@@ -259,10 +259,9 @@ Public Class Form1
                     0, _
                     True _
                 )
-                value = checkedValue
                 ' Row indexes stay aligned because the grid has sorting turned off, so display
                 ' order never differs from insertion order.
-                Me.editableList.Item(rowIndex).doEdit = value
+                Me.editableList.Item(rowIndex).doEdit = checkedValue
             End If
         Catch error_ As Exception
         End Try
@@ -386,12 +385,10 @@ Public Class Form1
     End Function
 
     Private Sub banner_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles banner.Click
-        Dim myProcess As New Process
         Process.Start("iexplore.exe", "www.webpublisher.example")
     End Sub
 
     Private Sub img_donate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles img_donate.Click
-        Dim myProcess As New Process
         Process.Start("iexplore.exe", Me.langAdmin.translate("DONATEURL"))
     End Sub
 End Class

@@ -77,7 +77,6 @@ Public Class flashProcess
     End Function
 
     Public Function editHTMLDoc() As String
-        Dim rKBuilder As New Regex("")
         '//para cada file, editarlo
         Dim matches As System.Text.RegularExpressions.MatchCollection = Regex.Matches(editedItem.innerText, "<object.*?</object>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         If matches.Count > 0 Then
@@ -105,8 +104,6 @@ Public Class flashProcess
                 If xMl.OuterXml.IndexOf("processed=""true""") = -1 Then
                     Dim objElmt As XmlElement = CType(xMl.SelectSingleNode("//object"), XmlElement)
                     objElmt.SetAttribute("processed", "true")
-                    '//Clonar los atributos del objeto con el src
-                    Dim attr As XmlAttribute = CType(objElmt.Attributes(0).CloneNode(False), XmlAttribute)
                     Dim embElmt As XmlElement = CType(xMl.SelectSingleNode("//embed"), XmlElement)
                     Dim strbuilder As New StringBuilder
 
@@ -131,7 +128,6 @@ Public Class flashProcess
                     strbuilder.Append(");" + vbCrLf)
                     strbuilder.Append("//-->" + vbCrLf)
                     strbuilder.Append("</script>")
-                    Dim scriptObj As String = strbuilder.ToString
 
                     '//Reemplazar el bloque en el documento Html.
                     Me.editedItem.innerText = editedItem.innerText.Replace(mtch.Value, strbuilder.ToString)
@@ -166,7 +162,6 @@ Public Class flashProcess
     End Function
 
     Public Function agregarScriptTags()
-        Dim rKb As New Regex("")
         ' If the first loader script is already linked, both tags are skipped.
         Dim mreg As Match = Regex.Match(editedItem.innerText, "<script.*FLRelease1\.js.*?</script>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         If Not mreg.Success Then

@@ -3,7 +3,6 @@
 ''' full text. Processing rewrites the text in place before it is written back to the file path.
 ''' </summary>
 Public Class pageFile
-    Inherits Object
     Private _name As String
     Private _path As String       '//path in the file system
     Private _localPath As String  '//path en the server

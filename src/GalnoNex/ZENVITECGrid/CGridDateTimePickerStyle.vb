@@ -130,8 +130,7 @@ Public Class CGridDateTimePickerStyle
 
     Protected Overrides Function GetPreferredSize(g As Graphics, value As Object) As Size
         ' The extra 4 px matches the inset used in Edit.
-        Dim prefSize As New Size(100, TimePicker.PreferredHeight + 4)
-        Return prefSize
+        Return New Size(100, TimePicker.PreferredHeight + 4)
     End Function
 
     Protected Overrides Function GetMinimumHeight() As Integer
