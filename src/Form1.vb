@@ -136,7 +136,7 @@ Public Class Form1
         ' Duplicates of the checked types are kept, and an empty piece between two commas is
         ' added as an empty string.
         If Me.txt_otros.Text <> "" Then
-            Dim count As Object
+            Dim count As Integer
             Dim auxFil As String() = Me.txt_otros.Text.Split(","c)
             count = 0
             While count < auxFil.Length
@@ -303,7 +303,7 @@ Public Class Form1
 
     Private Sub btn_selectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_selectAll.Click
         Dim pageFileIndex As Integer = 0
-        Dim pageFileLoop As Object
+        Dim pageFileLoop As pageFile
         For Each pageFileLoop In Me.editableList
             pageFileLoop.doEdit = True
             ' DataGrid.Item takes (row, column). Column 0 is the check column.
@@ -314,7 +314,7 @@ Public Class Form1
 
     Private Sub btn_selectNone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_selectNone.Click
         Dim pageFileIndex As Integer = 0
-        Dim pageFileLoop As Object
+        Dim pageFileLoop As pageFile
 
         For Each pageFileLoop In Me.editableList
             ' Each page's flag and its grid cell are cleared together, keeping the two in
@@ -327,7 +327,7 @@ Public Class Form1
 
     Private Sub btn_invertSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_invertSel.Click
         Dim pageFileIndex As Integer = 0
-        Dim pageFileLoop As Object
+        Dim pageFileLoop As pageFile
         For Each pageFileLoop In Me.editableList
             If Me.DataGrid1.Item(pageFileIndex, 0) = False Then
                 Me.DataGrid1.Item(pageFileIndex, 0) = True
