@@ -263,7 +263,7 @@ Public Class Form1
                 ' order never differs from insertion order.
                 Me.editableList.Item(rowIndex).doEdit = checkedValue
             End If
-        Catch error_ As Exception
+        Catch ex As Exception
         End Try
     End Sub
 

@@ -88,23 +88,23 @@ Public Class flashProcess
         Dim result As String
         For Each mtch As System.Text.RegularExpressions.Match In matches
             '///Crear un doc XML limpio con la descripción del objeto especificado
-            Dim xMl As New XmlDocument
+            Dim xmlDoc As New XmlDocument
             Dim okStructure As Boolean = True
             Try
-                xMl = buildXMLMatch(mtch.Value)
+                xmlDoc = buildXMLMatch(mtch.Value)
                 ' A block still to process needs its embed for the loader arguments; one without
                 ' it is reported like a malformed block and left as it is.
-                okStructure = xMl.OuterXml.IndexOf("processed=""true""") <> -1 OrElse xMl.SelectSingleNode("//embed") IsNot Nothing
+                okStructure = xmlDoc.OuterXml.IndexOf("processed=""true""") <> -1 OrElse xmlDoc.SelectSingleNode("//embed") IsNot Nothing
             Catch ex As Exception
                 '//error en la creación del XML
                 okStructure = False
             End Try
             If okStructure Then
                 '//Verificar que no se ha pocesado ya el elemento
-                If xMl.OuterXml.IndexOf("processed=""true""") = -1 Then
-                    Dim objElmt As XmlElement = CType(xMl.SelectSingleNode("//object"), XmlElement)
+                If xmlDoc.OuterXml.IndexOf("processed=""true""") = -1 Then
+                    Dim objElmt As XmlElement = CType(xmlDoc.SelectSingleNode("//object"), XmlElement)
                     objElmt.SetAttribute("processed", "true")
-                    Dim embElmt As XmlElement = CType(xMl.SelectSingleNode("//embed"), XmlElement)
+                    Dim embElmt As XmlElement = CType(xmlDoc.SelectSingleNode("//embed"), XmlElement)
                     Dim strbuilder As New StringBuilder
 
                     '//Setting the different sections of the script

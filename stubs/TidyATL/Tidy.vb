@@ -10,18 +10,18 @@ End Enum
 
 Namespace Tidy
     Public Class DocumentClass
-        Private Const Lib_ As String = "libtidy.so.5deb1"
-        <DllImport(Lib_)> Private Shared Function tidyCreate() As IntPtr
+        Private Const TidyLibrary As String = "libtidy.so.5deb1"
+        <DllImport(TidyLibrary)> Private Shared Function tidyCreate() As IntPtr
         End Function
-        <DllImport(Lib_)> Private Shared Sub tidyRelease(ByVal doc As IntPtr)
+        <DllImport(TidyLibrary)> Private Shared Sub tidyRelease(ByVal doc As IntPtr)
         End Sub
-        <DllImport(Lib_)> Private Shared Function tidyOptParseValue(ByVal doc As IntPtr, ByVal name As String, ByVal value As String) As Boolean
+        <DllImport(TidyLibrary)> Private Shared Function tidyOptParseValue(ByVal doc As IntPtr, ByVal name As String, ByVal value As String) As Boolean
         End Function
-        <DllImport(Lib_)> Private Shared Function tidyParseString(ByVal doc As IntPtr, ByVal text As Byte()) As Integer
+        <DllImport(TidyLibrary)> Private Shared Function tidyParseString(ByVal doc As IntPtr, ByVal text As Byte()) As Integer
         End Function
-        <DllImport(Lib_)> Private Shared Function tidyCleanAndRepair(ByVal doc As IntPtr) As Integer
+        <DllImport(TidyLibrary)> Private Shared Function tidyCleanAndRepair(ByVal doc As IntPtr) As Integer
         End Function
-        <DllImport(Lib_)> Private Shared Function tidySaveString(ByVal doc As IntPtr, ByVal buffer As Byte(), ByRef length As UInteger) As Integer
+        <DllImport(TidyLibrary)> Private Shared Function tidySaveString(ByVal doc As IntPtr, ByVal buffer As Byte(), ByRef length As UInteger) As Integer
         End Function
 
         ' Tidy's own names for the options of TidyOptionId.
